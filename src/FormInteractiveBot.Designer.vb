@@ -150,7 +150,6 @@ Partial Class FormInteractiveBot
         '
         'ButtonSave
         '
-        Me.ButtonSave.Enabled = False
         Me.ButtonSave.Location = New System.Drawing.Point(255, 12)
         Me.ButtonSave.Name = "ButtonSave"
         Me.ButtonSave.Size = New System.Drawing.Size(75, 23)

@@ -178,7 +178,7 @@ ErrorHandler:
 					Next
 					Dim postData As Byte() = Encoding.ASCII.GetBytes(postDataStr)
 
-					Dim req As HttpWebRequest = DirectCast(WebRequest.Create("https://api.a3rt.recruit.co.jp/talk/v1/smalltalk"), HttpWebRequest)
+					Dim req As HttpWebRequest = DirectCast(WebRequest.Create(ConfigurationManager.AppSettings("a3rt_url")), HttpWebRequest)
 
 					req.Method = "POST"
 					req.ContentType = "application/x-www-form-urlencoded"
@@ -305,7 +305,7 @@ ErrorHandler:
 		End If
 		Cursor.Current = Cursors.WaitCursor
 
-		Dim req As WebRequest = WebRequest.Create("https://rules.example/interactivebot_v4.json")
+		Dim req As WebRequest = WebRequest.Create(ConfigurationManager.AppSettings("download_url"))
 		Dim resp As WebResponse = req.GetResponse()
 		Dim st As Stream = resp.GetResponseStream()
 		Dim sr As New StreamReader(st, System.Text.Encoding.UTF8)
@@ -376,7 +376,8 @@ ErrorHandler:
 			Dim io As New grade_select_questions()
 			io.regexp = TextBoxRegexp.Text
 			io.value = TextBoxValue.Text
-			root.questions.SetValue(io, root.questions.Length)
+			ReDim Preserve root.questions(root.questions.Length)
+			root.questions.SetValue(io, root.questions.Length - 1)
 			Dim sw As New StreamWriter("interactivebot_v4.json", False, System.Text.Encoding.GetEncoding("utf-8"))
 			sw.Write(Me.Serialize(root))
 			sw.Close()

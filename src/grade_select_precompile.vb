@@ -45,3 +45,8 @@ Public Class grade_select_results
     Property perplexity() As Double
     Property reply() As String
 End Class
+Public Class grade_select_root_a3rt
+    Property status() As Integer
+    Property message() As String
+    Property results() As grade_select_results()
+End Class
