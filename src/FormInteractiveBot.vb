@@ -90,7 +90,7 @@ ErrorHandler:
 
 						TextBoxRegexp.Text = root.questions(i).regexp
 						TextBoxValue.Text = root.questions(i).value
-						TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text & """,""value"":""" & TextBoxValue.Text & """}"
+						TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValue.Text.Replace("\", "\\").Replace("""", "\""") & """}"
 
 						.Items.Add(New ListViewItem("■questions"))
 
@@ -154,7 +154,7 @@ ErrorHandler:
 						End If
 					Next
 
-					TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text & """,""value"":""" & TextBoxValueAdd.Text & """}"
+					TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValueAdd.Text.Replace("\", "\\").Replace("""", "\""") & """}"
 
 				End If
 
@@ -222,7 +222,7 @@ ErrorHandler:
 							If TextBoxRegexp.Text = "" And TextBoxValue.Text = "" Then
 								TextBoxRegexp.Text = root.answers(i).regexp
 								TextBoxValue.Text = root.answers(i).value
-								TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text & """,""value"":""" & TextBoxValue.Text & """}"
+								TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValue.Text.Replace("\", "\\").Replace("""", "\""") & """}"
 							End If
 
 							.Items.Add(New ListViewItem("■answers"))
@@ -279,7 +279,7 @@ ErrorHandler:
 								End If
 							Next
 
-							TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text & """,""value"":""" & TextBoxValueAdd.Text & """}"
+							TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValueAdd.Text.Replace("\", "\\").Replace("""", "\""") & """}"
 
 						End If
 

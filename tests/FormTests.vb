@@ -36,6 +36,11 @@ Public Class FormTests
         Reg(form, "  ")
         Assert.Equal("", form.Controls("TextBoxText").Text)
         Assert.Equal(3, Rows(form).Length)
+
+        File.WriteAllText("interactivebot_v4.json", "{""formats"":[],""questions"":[{""regexp"":""\\d\""$"",""value"":""\\""}],""answers"":[]}")
+        Click(form, "ButtonReload")
+        Reg(form, "1""")
+        Assert.Equal("{""regexp"":""\\d\""$"",""value"":""\\""}", form.Controls("TextBoxResult").Text)
     End Sub
 
     <Fact>
@@ -62,6 +67,9 @@ Public Class FormTests
         form.Controls("TextBoxValueAdd").Text = "追加"
         Raise(form, "TextBoxValueAdd", "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal({"■questions", "やあ", "元気？"}, Rows(form))
+        form.Controls("TextBoxRegexpAdd").Text = "(\S)""?"
+        Raise(form, "TextBoxValueAdd", "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal("{""regexp"":""(\\S)\""?"",""value"":""追加""}", form.Controls("TextBoxResultAdd").Text)
     End Sub
 
     <Fact>

@@ -53,11 +53,12 @@ Public Class ServerTests
         Assert.Equal({"■questions", "犬が好きなんですね", "私も犬は好きです", "■a3rt", "「犬が好き」って何？", "■answers", "犬が好きのことです", "説明しますね"}, Rows(form))
         Assert.Equal("(.+)が好き", form.Controls("TextBoxRegexp").Text)
 
-        form.Controls("TextBoxRegexpAdd").Text = "って(何)"
+        form.Controls("TextBoxRegexpAdd").Text = "って(\S)"
         form.Controls("TextBoxValueAdd").Text = "$1?"
         Reg(form, "天気")
         Assert.Equal({"■a3rt", "「天気」って何？", "■answers", "天気のことです", "説明しますね", "■answers(add)", "何?"}, Rows(form))
         Assert.Equal("^「([^」]+)」", form.Controls("TextBoxRegexp").Text)
+        Assert.Equal("{""regexp"":""って(\\S)"",""value"":""$1?""}", form.Controls("TextBoxResultAdd").Text)
     End Sub
 
     <Fact>
