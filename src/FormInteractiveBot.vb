@@ -12,10 +12,10 @@ Public Class FormInteractiveBot
 	Dim root As grade_select_root
 
 	''' <summary>
-	''' Wired to ButtonReload. Reads the rule file from the current working directory and
-	''' replaces root only when parsing succeeds.
+	''' Reads the rule file from the current working directory and replaces root only when
+	''' parsing succeeds.
 	''' </summary>
-	Private Sub ButtonLoad_Click(sender As Object, e As EventArgs) Handles ButtonReload.Click
+	Private Sub ButtonReload_Click(sender As Object, e As EventArgs) Handles ButtonReload.Click
 
 		On Error GoTo ErrorHandler
 		Cursor.Current = Cursors.WaitCursor
