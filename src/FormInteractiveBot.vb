@@ -373,11 +373,11 @@ ErrorHandler:
 
 		If TextBoxResult.Text <> "" Then
 
-			Dim io As New grade_select_questions()
-			io.regexp = TextBoxRegexp.Text
-			io.value = TextBoxValue.Text
+			Dim question As New grade_select_questions()
+			question.regexp = TextBoxRegexp.Text
+			question.value = TextBoxValue.Text
 			ReDim Preserve root.questions(root.questions.Length)
-			root.questions.SetValue(io, root.questions.Length - 1)
+			root.questions.SetValue(question, root.questions.Length - 1)
 			Dim sw As New StreamWriter("interactivebot_v4.json", False, System.Text.Encoding.GetEncoding("utf-8"))
 			sw.Write(Me.Serialize(root))
 			sw.Close()
