@@ -526,7 +526,7 @@ ErrorHandler:
 	''' </summary>
 	Public Function Serialize(ByVal target As Object) As String
 		Using ms As New MemoryStream()
-			Dim serializer As New DataContractJsonSerializer(target.[GetType]())
+			Dim serializer As New DataContractJsonSerializer(target.GetType())
 			serializer.WriteObject(ms, target)
 			Return Encoding.UTF8.GetString(ms.ToArray())
 		End Using
