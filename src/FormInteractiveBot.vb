@@ -90,7 +90,7 @@ ErrorHandler:
 
 						TextBoxRegexp.Text = root.questions(i).regexp
 						TextBoxValue.Text = root.questions(i).value
-						TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValue.Text.Replace("\", "\\").Replace("""", "\""") & """}"
+						TextBoxResult.Text = "{""regexp"":""" & EscapeJson(TextBoxRegexp.Text) & """,""value"":""" & EscapeJson(TextBoxValue.Text) & """}"
 
 						.Items.Add(New ListViewItem("■questions"))
 
@@ -154,7 +154,7 @@ ErrorHandler:
 						End If
 					Next
 
-					TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValueAdd.Text.Replace("\", "\\").Replace("""", "\""") & """}"
+					TextBoxResultAdd.Text = "{""regexp"":""" & EscapeJson(TextBoxRegexpAdd.Text) & """,""value"":""" & EscapeJson(TextBoxValueAdd.Text) & """}"
 
 				End If
 
@@ -222,7 +222,7 @@ ErrorHandler:
 							If TextBoxRegexp.Text = "" And TextBoxValue.Text = "" Then
 								TextBoxRegexp.Text = root.answers(i).regexp
 								TextBoxValue.Text = root.answers(i).value
-								TextBoxResult.Text = "{""regexp"":""" & TextBoxRegexp.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValue.Text.Replace("\", "\\").Replace("""", "\""") & """}"
+								TextBoxResult.Text = "{""regexp"":""" & EscapeJson(TextBoxRegexp.Text) & """,""value"":""" & EscapeJson(TextBoxValue.Text) & """}"
 							End If
 
 							.Items.Add(New ListViewItem("■answers"))
@@ -279,7 +279,7 @@ ErrorHandler:
 								End If
 							Next
 
-							TextBoxResultAdd.Text = "{""regexp"":""" & TextBoxRegexpAdd.Text.Replace("\", "\\").Replace("""", "\""") & """,""value"":""" & TextBoxValueAdd.Text.Replace("\", "\\").Replace("""", "\""") & """}"
+							TextBoxResultAdd.Text = "{""regexp"":""" & EscapeJson(TextBoxRegexpAdd.Text) & """,""value"":""" & EscapeJson(TextBoxValueAdd.Text) & """}"
 
 						End If
 
@@ -519,6 +519,13 @@ ErrorHandler:
 		Using ms As New MemoryStream(Encoding.UTF8.GetBytes(json))
 			Return CType(serializer.ReadObject(ms), T)
 		End Using
+	End Function
+
+	''' <summary>
+	''' Escapes backslashes and double quotes so text can stand inside a JSON string.
+	''' </summary>
+	Private Function EscapeJson(ByVal text As String) As String
+		Return text.Replace("\", "\\").Replace("""", "\""")
 	End Function
 
 	''' <summary>
